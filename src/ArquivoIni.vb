@@ -1,4 +1,4 @@
-Module ArquivoIni
+Public Module ArquivoIni
 
     Public ArquivoConfiguracao As String = Application.StartupPath & "\autoclique.ini"
 

@@ -1,4 +1,4 @@
-Module Funcoes
+Public Module Funcoes
 
     'Gerador de Logs
     Public Sub GerarLog(Mensagem As String)

@@ -1,4 +1,4 @@
-Module Idioma
+Public Module Idioma
 
 
     Public _IdiomaPadrao As String = Application.StartupPath & "\idiomas\pt-br.xml"

@@ -1,7 +1,7 @@
 Imports System.Xml
 Imports System.IO
 
-Module TraduzirXML
+Public Module TraduzirXML
     Public Sub TraduzirTextos(ArquivoXML As String, Chave As String, Formulario As Form, Painel As Control)
         ' A missing file leaves the screen unchanged; any exception inside is swallowed, so
         ' assignments made before it stay and the rest are skipped.
