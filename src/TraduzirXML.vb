@@ -55,7 +55,7 @@ Public Module TraduzirXML
                                         tooltip.SetToolTip(imagem, Label.Attributes("text").Value)
 
                                     ElseIf Mid(Control.Tag, 1, 1).ToUpper = "S" Then
-                                        Dim status As StatusStrip = Painel.Controls(Control.Name)
+                                        Dim status As StatusStrip = TryCast(Painel.Controls(Control.Name), StatusStrip)
                                         Control.Text = Label.Attributes("text").Value
 
                                     Else
@@ -178,9 +178,12 @@ Public Module TraduzirXML
                         End If
                     Next
 
+                    ' The title is set before the controls are visited, so a form without tagged
+                    ' controls gets it too.
+                    If Formulario.Tag = Label.Attributes("name").Value Then Formulario.Text = Label.Attributes("text").Value
+
                     For Each Controle As Control In colecao2
-                        ' The form title is set here once the form's tag matches the entry, before
-                        ' control tags are considered.
+                        ' An entry that names the form is not matched against control tags.
                         If Formulario.Tag = Label.Attributes("name").Value Then
                             Formulario.Text = Label.Attributes("text").Value
                         Else
@@ -236,7 +239,6 @@ Public Module TraduzirXML
                                 Dim botao As Button = Painel.Controls(Control.Name)
                                 botao.AutoSize = True
                             End If
-                        Else
                             If Mid(Control.Tag, 1, 1).ToUpper = "L" Then
                                 Dim texto As Label = Painel.Controls(Control.Name)
                                 tooltip.SetToolTip(texto, Lista_XML.Attributes("text").Value)

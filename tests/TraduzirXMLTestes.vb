@@ -53,7 +53,7 @@ Public Class TraduzirXMLTestes
 
     <Fact>
     Public Sub TraduzirTextosControlesComparaCincoLetrasDaTag()
-        Dim arquivo = ArquivoIdioma("<tela><control name='Bconf' text='Confirmar' /></tela>")
+        Dim arquivo = ArquivoIdioma("<tela><control name='Ldica' text='Dica' /><control name='Bconf' text='Confirmar' /></tela>")
         Dim painel As New Panel
         Dim botao As New Button With {.Name = "btnConfirmar", .Tag = "Bconf01", .Text = "OK"}
         Dim texto As New Label With {.Name = "lblDica", .Tag = "Ldica", .Text = "?"}
@@ -63,8 +63,8 @@ Public Class TraduzirXMLTestes
 
         Assert.Equal("Confirmar", botao.Text)
         Assert.True(botao.AutoSize)
-        Assert.Equal("?", texto.Text)
-        Assert.Equal("Confirmar", Dica(texto))
+        Assert.Equal("Dica", texto.Text)
+        Assert.Equal("Dica", Dica(texto))
     End Sub
 
     <Fact>
