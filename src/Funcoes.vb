@@ -22,9 +22,9 @@ Public Module Funcoes
 
                 If Not exists Then
                     sw.WriteLine("[" & Date.Now & "]" & Mensagem)
+                Else
+                    sw.WriteLine("[" & Date.Now & "]" & Mensagem)
                 End If
-
-                sw.WriteLine("[" & Date.Now & "]" & Mensagem)
 
             End Using
 

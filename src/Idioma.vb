@@ -73,7 +73,7 @@ Public Module Idioma
         Dim arquivos() As String = IO.Directory.GetFiles(pastaDoArquivo, "*.png")
 
         For Each arquivo As String In arquivos
-            ListaImagens.Images.Add(IO.Path.GetFileName(arquivo).Replace(".png", ""), Image.FromFile(arquivo))
+            ListaImagens.Images.Add(IO.Path.GetFileNameWithoutExtension(arquivo), Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(arquivo))))
         Next
 
     End Sub
