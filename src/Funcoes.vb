@@ -20,11 +20,7 @@ Public Module Funcoes
 
             Using sw As System.IO.StreamWriter = New System.IO.StreamWriter(LogPath, True)
 
-                If Not exists Then
-                    sw.WriteLine("[" & Date.Now & "]" & Mensagem)
-                Else
-                    sw.WriteLine("[" & Date.Now & "]" & Mensagem)
-                End If
+                sw.WriteLine("[" & Date.Now & "]" & Mensagem)
 
             End Using
 

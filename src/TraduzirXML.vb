@@ -184,9 +184,7 @@ Public Module TraduzirXML
 
                     For Each Controle As Control In colecao2
                         ' An entry that names the form is not matched against control tags.
-                        If Formulario.Tag = Label.Attributes("name").Value Then
-                            Formulario.Text = Label.Attributes("text").Value
-                        Else
+                        If Formulario.Tag <> Label.Attributes("name").Value Then
                             ' This is an exact type test, so a class derived from PictureBox falls
                             ' to the Text branch instead of getting a tooltip.
                             If Controle.GetType Is GetType(PictureBox) Then
