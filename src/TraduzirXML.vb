@@ -21,7 +21,7 @@ Public Module TraduzirXML
                 ' XPath element names are case-sensitive and the key is lowercased first, so
                 ' sections in the file must be lowercase, e.g. Chave "FormPrincipal" selects
                 ' "/controls/formprincipal/control".
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
                 Dim colecao As List(Of Control) = Formulario.FindAllChildren
 
                 ' Every entry is checked against every control; when two entries share a name, the
@@ -55,7 +55,6 @@ Public Module TraduzirXML
                                         tooltip.SetToolTip(imagem, Label.Attributes("text").Value)
 
                                     ElseIf Mid(Control.Tag, 1, 1).ToUpper = "S" Then
-                                        Dim status As StatusStrip = TryCast(Painel.Controls(Control.Name), StatusStrip)
                                         Control.Text = Label.Attributes("text").Value
 
                                     Else
@@ -91,7 +90,7 @@ Public Module TraduzirXML
                                         }
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
                 Dim colecao As List(Of Control) = Painel.FindAllChildren
                 For Each Label As XmlNode In lista
                     For Each Control As Control In colecao
@@ -125,18 +124,9 @@ Public Module TraduzirXML
     Public Sub TraduzirStatusStrip(ArquivoXML As String, Chave As String, Formulario As Form, Painel As StatusStrip)
         If File.Exists(ArquivoXML) Then
             Try
-                Dim tooltip = New ToolTip With {
-                     .AutoPopDelay = 5000,
-                     .InitialDelay = 100,
-                     .ReshowDelay = 10,
-                     .ShowAlways = True,
-                     .IsBalloon = False
-                     }
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
-                Dim colecao As List(Of Control) = Painel.FindAllChildren
-
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
                 For Each Lista_XML As XmlNode In lista
                     ' Only the strip's top-level items are visited; Tag and Text are late-bound
                     ' because the loop variable is Object.
@@ -165,7 +155,7 @@ Public Module TraduzirXML
                 doc.Load(ArquivoXML)
                 ' Unlike most methods here, the key is not lowercased, so the section name in the
                 ' file must match Chave exactly in case.
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave & "/control")
                 Dim colecao2 As New List(Of Control)
                 Dim colecao As List(Of Control) = Formulario.FindAllChildren
 
@@ -223,7 +213,7 @@ Public Module TraduzirXML
                                         }
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
                 Dim colecao As List(Of Control) = Painel.FindAllChildren
 
                 For Each Lista_XML As XmlNode In lista
@@ -262,7 +252,7 @@ Public Module TraduzirXML
 
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
 
                 For Each Label As XmlNode In lista
                     Dim i As Integer = 0
@@ -291,7 +281,7 @@ Public Module TraduzirXML
             Try
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
 
                 ' Clearing happens only after the file has loaded, so a missing or unreadable file
                 ' leaves the current items in place.
@@ -320,7 +310,7 @@ Public Module TraduzirXML
 
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
 
                 For Each Label As XmlNode In lista
                     Dim i As Integer = 0
@@ -347,17 +337,9 @@ Public Module TraduzirXML
     Public Sub TraduzirMenuContexto(ArquivoXML As String, Chave As String, Formulario As Form, Menu As ContextMenuStrip)
         If File.Exists(ArquivoXML) Then
             Try
-                Dim tooltip = New ToolTip With {
-                                        .AutoPopDelay = 5000,
-                                        .InitialDelay = 100,
-                                        .ReshowDelay = 10,
-                                        .ShowAlways = True,
-                                        .IsBalloon = False
-                                        }
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
-                Dim colecao2 As New List(Of ToolStripItem)
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
                 Dim colecao As New List(Of ToolStripItem)
 
                 ' Nested submenus are flattened first so items at any depth can be matched.
@@ -383,16 +365,9 @@ Public Module TraduzirXML
     Public Sub TraduzirMenuToolStrip(ArquivoXML As String, Chave As String, Formulario As Form, Menu As ToolStrip)
         If File.Exists(ArquivoXML) Then
             Try
-                Dim tooltip = New ToolTip With {
-                                        .AutoPopDelay = 5000,
-                                        .InitialDelay = 100,
-                                        .ReshowDelay = 10,
-                                        .ShowAlways = True,
-                                        .IsBalloon = False
-                                        }
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
 
                 For Each Label As XmlNode In lista
                     ' Only top-level items are visited; children of drop-down items here are not
@@ -415,16 +390,9 @@ Public Module TraduzirXML
     Public Sub TraduzirMenuToolStripDropDownButton(ArquivoXML As String, Chave As String, Formulario As Form, Menu As ToolStripDropDownButton)
         If File.Exists(ArquivoXML) Then
             Try
-                Dim tooltip = New ToolTip With {
-                                        .AutoPopDelay = 5000,
-                                        .InitialDelay = 100,
-                                        .ReshowDelay = 10,
-                                        .ShowAlways = True,
-                                        .IsBalloon = False
-                                        }
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
 
                 For Each Label As XmlNode In lista
                     ' Only the direct drop-down items are visited, and Tag and Text are resolved
@@ -453,7 +421,7 @@ Public Module TraduzirXML
             Try
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave.ToLower + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave.ToLower & "/control")
 
                 For Each Lista_Chave As XmlNode In lista
                     Dim i As Integer = 0
@@ -494,7 +462,7 @@ Public Module TraduzirXML
                 doc.Load(ArquivoXML)
                 ' The key is used as given, so its case must match the section element in the file
                 ' exactly.
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/") + Chave + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/" & Chave & "/control")
 
                 For Each lista_xml As XmlNode In lista
                     ' Names match case-insensitively and the first match is returned; any failure
@@ -524,7 +492,7 @@ Public Module TraduzirXML
             Try
                 Dim doc As New XmlDocument()
                 doc.Load(ArquivoXML)
-                Dim lista As XmlNodeList = doc.SelectNodes(Convert.ToString("/controls/idioma") + "/control")
+                Dim lista As XmlNodeList = doc.SelectNodes("/controls/idioma/control")
 
                 For Each Label As XmlNode In lista
                     ' The entry name is lowercased but opcao is not, so opcao must be passed in
