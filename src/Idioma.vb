@@ -81,7 +81,6 @@ Public Module Idioma
     Public Function AchaBandeira(ListaImagens As ImageList, Icone As String) As Image
 
         Dim IconeImagem As Image = Nothing
-        Dim sucess As Boolean = False
         Dim I As Integer = 0
 
         For Each key As String In ListaImagens.Images.Keys
@@ -100,12 +99,8 @@ Public Module Idioma
         Next
 
 
-        If sucess = True Then
-        Else
-            ' When no key matches, the built-in language icon is returned.
-            IconeImagem = My.Resources.language
-
-        End If
+        ' When no key matches, the built-in language icon is returned.
+        IconeImagem = My.Resources.language
 
 
         Return IconeImagem
